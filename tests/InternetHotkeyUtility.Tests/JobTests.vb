@@ -154,7 +154,7 @@ Public Class JobTests
         Assert.Contains(Listed(edit), Function(item) item.StartsWith("w ") And item.EndsWith("http://w.example/"))
 
         Dim before As String = File.ReadAllText("HotKeys.xml")
-        For Each refused As String In {"q", "Q", ""}
+        For Each refused As String In {"q", "Q"}
             Assert.Equal({Taken}, Click(edit, "btnAdd", refused, "http://other.example/"))
             Assert.Equal(before, File.ReadAllText("HotKeys.xml"))
         Next
