@@ -38,7 +38,7 @@ Public Class JobTests
         File.WriteAllText("HotKeys.xml", text + "</Shortcuts>")
     End Sub
 
-    ''' <summary>The pairs in HotKeys.xml as "key url", in file order; Nothing for a root other than an empty Shortcuts.</summary>
+    ''' <summary>The pairs under HotKeys.xml's Shortcuts root as "Key=k URL=u", in file order.</summary>
     Private Function Stored() As List(Of String)
         Dim document As New XmlDocument
         document.Load("HotKeys.xml")
@@ -57,6 +57,13 @@ Public Class JobTests
     Private Function OpenEditor() As Edit
         CType(OpenMainForm().Controls("btnEdit"), Button).PerformClick()
         Return Application.OpenForms.OfType(Of Edit)().Single()
+    End Function
+
+    ''' <summary>The editor that a delete opened in place of the one given.</summary>
+    Private Function Reopened(ByVal edit As Edit) As Edit
+        Dim editor As Edit = Application.OpenForms.OfType(Of Edit)().Single()
+        Assert.NotSame(edit, editor)
+        Return editor
     End Function
 
     Private Function Listed(ByVal edit As Edit) As String()
@@ -171,9 +178,7 @@ Public Class JobTests
 
         Assert.Empty(Click(edit, "Button1", "q"))
         Assert.Equal({"Key=w URL=http://w.example/", "Key=e URL=http://e.example/"}, Stored())
-        Dim reopened As Edit = Application.OpenForms.OfType(Of Edit)().Single()
-        Assert.NotSame(edit, reopened)
-        Assert.Equal({"w :goes to: http://w.example/", "e :goes to: http://e.example/"}, Listed(reopened))
+        Assert.Equal({"w :goes to: http://w.example/", "e :goes to: http://e.example/"}, Listed(Reopened(edit)))
     End Sub
 
     <Fact>
@@ -183,9 +188,7 @@ Public Class JobTests
 
         Assert.Empty(Click(edit, "btnDelete"))
         Assert.Empty(Stored())
-        Dim reopened As Edit = Application.OpenForms.OfType(Of Edit)().Single()
-        Assert.NotSame(edit, reopened)
-        Assert.Empty(Listed(reopened))
+        Assert.Empty(Listed(Reopened(edit)))
     End Sub
 
 End Class
