@@ -173,8 +173,9 @@ Public Class JobTests
         Store("q", "http://q.example/", "w", "http://w.example/", "q", "http://q2.example/", "e", "http://e.example/")
         Dim edit As Edit = OpenEditor()
 
+        Dim before As String = File.ReadAllText("HotKeys.xml")
         Assert.Equal({Nonexistent}, Click(edit, "Button1", "z"))
-        Assert.Equal(4, Stored().Count)
+        Assert.Equal(before, File.ReadAllText("HotKeys.xml"))
 
         Assert.Empty(Click(edit, "Button1", "q"))
         Assert.Equal({"Key=w URL=http://w.example/", "Key=e URL=http://e.example/"}, Stored())
