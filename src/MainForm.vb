@@ -8,6 +8,12 @@ Public Class MainForm
     ''' </summary>
     Public Shared theKeys() As String = New String() {"q", "w", "e", "r", "t", "y", "u", "i", "o", "p", "a", "s", "d", "f", "g", "h", "j", "k", "l", "z", "x", "c", "v", "b", "n", "m", "1", "2", "3", "4", "5", "6", "7", "8", "9", "0", "-", "=", "[", "]", "\", ";", "'", ",", ".", "/", "`"}
 
+    ''' <summary>
+    ''' The key codes of theKeys, in the same order, as a US keyboard sends them; the main window
+    ''' finds a released key's character here.
+    ''' </summary>
+    Public Shared theKeyCodes() As Keys = New Keys() {Keys.Q, Keys.W, Keys.E, Keys.R, Keys.T, Keys.Y, Keys.U, Keys.I, Keys.O, Keys.P, Keys.A, Keys.S, Keys.D, Keys.F, Keys.G, Keys.H, Keys.J, Keys.K, Keys.L, Keys.Z, Keys.X, Keys.C, Keys.V, Keys.B, Keys.N, Keys.M, Keys.D1, Keys.D2, Keys.D3, Keys.D4, Keys.D5, Keys.D6, Keys.D7, Keys.D8, Keys.D9, Keys.D0, Keys.OemMinus, Keys.Oemplus, Keys.OemOpenBrackets, Keys.OemCloseBrackets, Keys.OemPipe, Keys.OemSemicolon, Keys.OemQuotes, Keys.Oemcomma, Keys.OemPeriod, Keys.OemQuestion, Keys.Oemtilde}
+
     Public Sub New()
         MyBase.New()
 
@@ -28,9 +34,12 @@ Public Class MainForm
         Dim bigD As XmlNodeList = XMLDOC.SelectNodes("/Shortcuts/HotKey/Key")
 
         Dim doug As XmlNode
+        ' The released key's place in theKeyCodes, or -1 for a key that may not be assigned.
+        Dim found As Integer = Array.IndexOf(theKeyCodes, e.KeyCode)
         For Each doug In bigD
-            ' Both sides are lowercased, so pressing Q gives "q" and matches a stored "q" or "Q".
-            If e.KeyCode.ToString.ToLower() = doug.InnerText.ToLower Then
+            ' The key's character in theKeys is lowercase and the stored key is lowercased, so
+            ' pressing Q matches a stored "q" or "Q", and pressing 1 matches a stored "1".
+            If found >= 0 AndAlso theKeys(found) = doug.InnerText.ToLower Then
                 Dim ie As SHDocVw.InternetExplorer
                 ie = New InternetExplorer()
                 ' ChildNodes(1) is the URL, given the Key-then-URL order Edit writes. Each

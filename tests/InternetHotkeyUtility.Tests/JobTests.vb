@@ -126,7 +126,8 @@ Public Class JobTests
 
     <Fact>
     Public Sub ReleasedKeyOpensEveryMatchingWebsite()
-        Store("q", "http://q.example/", "w", "http://w.example/", "Q", "http://big-q.example/")
+        Store("q", "http://q.example/", "w", "http://w.example/", "Q", "http://big-q.example/",
+              "1", "http://one.example/", "-", "http://minus.example/")
         Dim main As MainForm = OpenMainForm()
         Dim button As Control = main.Controls("btnEdit")
         Dim printed As New StringWriter
@@ -134,8 +135,10 @@ Public Class JobTests
         System.Console.SetOut(printed)
         Try
             ' The key reaches the focused button as a window message; KeyPreview hands it to the form.
-            Dim release As Message = Message.Create(button.Handle, &H101, New IntPtr(Keys.Q), IntPtr.Zero)
-            GetType(Control).GetMethod("WndProc", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(button, New Object() {release})
+            For Each key As Keys In {Keys.Q, Keys.D1, Keys.OemMinus}
+                Dim release As Message = Message.Create(button.Handle, &H101, New IntPtr(key), IntPtr.Zero)
+                GetType(Control).GetMethod("WndProc", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(button, New Object() {release})
+            Next
         Finally
             System.Console.SetOut(console)
         End Try
@@ -143,6 +146,9 @@ Public Class JobTests
         Assert.Contains("http://q.example/", printed.ToString())
         Assert.Contains("http://big-q.example/", printed.ToString())
         Assert.DoesNotContain("http://w.example/", printed.ToString())
+        ' A digit or punctuation key opens the pair stored under its character.
+        Assert.Contains("http://one.example/", printed.ToString())
+        Assert.Contains("http://minus.example/", printed.ToString())
     End Sub
 
     <Fact>
