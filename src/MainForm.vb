@@ -31,20 +31,20 @@ Public Class MainForm
         Dim XMLDOC As XmlDocument = New XmlDocument
         XMLDOC.XmlResolver = Nothing
         XMLDOC.Load("HotKeys.xml")
-        Dim bigD As XmlNodeList = XMLDOC.SelectNodes("/Shortcuts/HotKey/Key")
+        Dim keyNodes As XmlNodeList = XMLDOC.SelectNodes("/Shortcuts/HotKey/Key")
 
-        Dim doug As XmlNode
+        Dim keyNode As XmlNode
         ' The released key's place in theKeyCodes, or -1 for a key that may not be assigned.
         Dim found As Integer = Array.IndexOf(theKeyCodes, e.KeyCode)
-        For Each doug In bigD
+        For Each keyNode In keyNodes
             ' The key's character in theKeys is lowercase and the stored key is lowercased, so
             ' pressing Q matches a stored "q" or "Q", and pressing 1 matches a stored "1".
-            If found >= 0 AndAlso theKeys(found) = doug.InnerText.ToLower Then
+            If found >= 0 AndAlso theKeys(found) = keyNode.InnerText.ToLower Then
                 Dim ie As SHDocVw.InternetExplorer
                 ie = New InternetExplorer()
                 ' ChildNodes(1) is the URL, given the Key-then-URL order Edit writes. Each
                 ' matching pair opens its own Internet Explorer window.
-                ie.Navigate2(doug.ParentNode.ChildNodes(1).InnerText)
+                ie.Navigate2(keyNode.ParentNode.ChildNodes(1).InnerText)
                 ie.Visible = True
             End If
         Next
@@ -64,10 +64,10 @@ Public Class MainForm
         Else
 
             Dim document As XmlDocument = New XmlDocument
-            Dim writeMode As XmlNode
+            Dim root As XmlNode
 
-            writeMode = document.CreateElement("Shortcuts")
-            document.AppendChild(writeMode)
+            root = document.CreateElement("Shortcuts")
+            document.AppendChild(root)
             document.Save("HotKeys.xml")
 
 
