@@ -27,13 +27,13 @@ Public Class Edit
     Private Sub btnAdd_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnAdd.Click
 
 
-        Dim writeMode As XmlNode
+        Dim hotKeyNode As XmlNode
         Dim document As XmlDocument = New XmlDocument
         ' With no resolver, loading does not fetch external resources named in the file.
         document.XmlResolver = Nothing
 
         document.Load("HotKeys.xml")
-        writeMode = document.CreateElement("HotKey")
+        hotKeyNode = document.CreateElement("HotKey")
 
         Dim HotKey As String = InputBox("Please Enter in a valid one character hot key.")
         Dim HotURL As String = InputBox("Please Enter a valid Website to go to when you press the specified hot key.")
@@ -41,16 +41,16 @@ Public Class Edit
 
 
         Dim DaElement, DaURL As XmlNode
-        Dim det As Integer = 1
-        Dim gat As Boolean = False
+        Dim keyFree As Integer = 1
+        Dim keyAllowed As Boolean = False
         Dim KeyList As XmlNodeList
-        Dim Dog As Boolean = True
+        Dim keyTaken As Boolean = True
 
 
         ' The key is accepted only if it is one of the allowed keys in MainForm.theKeys.
         For i = 0 To MainForm.theKeys.Length - 1
             If HotKey = MainForm.theKeys(i) Then
-                gat = True
+                keyAllowed = True
             End If
         Next
 
@@ -59,16 +59,16 @@ Public Class Edit
         ' A key already stored blocks the add, so each key maps to at most one website.
         For Each DaElement In KeyList
             If DaElement.InnerText = HotKey Then
-                det = 0
+                keyFree = 0
             End If
         Next
 
 
-        If det = 1 Then
-            Dog = False
+        If keyFree = 1 Then
+            keyTaken = False
         End If
         ' Adds only when the key is allowed and not yet stored.
-        If gat = True And Dog = False Then
+        If keyAllowed = True And keyTaken = False Then
 
             DaElement = document.CreateElement("Key")
             DaURL = document.CreateElement("URL")
@@ -76,12 +76,12 @@ Public Class Edit
 
             ' Key must be the first child and URL the second, because MainForm and the single
             ' delete read the URL as ChildNodes(1).
-            writeMode.AppendChild(DaElement)
-            writeMode.AppendChild(DaURL)
+            hotKeyNode.AppendChild(DaElement)
+            hotKeyNode.AppendChild(DaURL)
             DaURL.AppendChild(document.CreateTextNode(HotURL))
 
             DaElement.AppendChild(document.CreateTextNode(HotKey))
-            document.DocumentElement.AppendChild(writeMode)
+            document.DocumentElement.AppendChild(hotKeyNode)
             document.Save("HotKeys.xml")
             ListHotKeys.Items.Add(HotKey + " : goes to: " + HotURL)
 
@@ -142,17 +142,17 @@ Public Class Edit
         File.Delete("HotKeys.xml")
         Dim document As XmlDocument = New XmlDocument
 
-        Dim writeMode As XmlNode
+        Dim root As XmlNode
 
-        writeMode = document.CreateElement("Shortcuts")
-        document.AppendChild(writeMode)
+        root = document.CreateElement("Shortcuts")
+        document.AppendChild(root)
         document.Save("HotKeys.xml")
 
 
         ' A fresh Edit reloads the list from the file, and then this one closes.
-        Dim roy As New Edit
+        Dim newEdit As New Edit
 
-        roy.Show()
+        newEdit.Show()
         Me.Close()
 
 
@@ -162,8 +162,8 @@ Public Class Edit
 
         Dim delete As String = InputBox("hotkey to delete")
         Dim document As XmlDocument = New XmlDocument
-        Dim writeMode As XmlNode
-        Dim det As Boolean = False
+        Dim root As XmlNode
+        Dim keyFound As Boolean = False
 
 
         document.XmlResolver = Nothing
@@ -175,21 +175,21 @@ Public Class Edit
         ' This first pass only checks that the key exists. Nothing is rewritten if it does not.
         For Each DaElement In DaNodeList
             If DaElement.InnerText = delete Then
-                det = True
+                keyFound = True
             End If
         Next
 
-        If det = True Then
+        If keyFound = True Then
 
             ' Rows 0 to theKeys.Length give 48 rows. Column 1 holds the key, column 2 the URL, and
             ' column 0 is unused.
-            Dim mike(MainForm.theKeys.Length, 2) As String
+            Dim pairs(MainForm.theKeys.Length, 2) As String
             Dim i As Integer = 0
             For Each DaElement In DaNodeList
                 ' Every pair whose key matches is dropped, not just the first.
                 If DaElement.InnerText <> delete Then
-                    mike(i, 1) = DaElement.InnerText
-                    mike(i, 2) = DaElement.ParentNode.ChildNodes(1).InnerText
+                    pairs(i, 1) = DaElement.InnerText
+                    pairs(i, 2) = DaElement.ParentNode.ChildNodes(1).InnerText
                     i = i + 1
                 End If
             Next
@@ -199,33 +199,33 @@ Public Class Edit
             Dim newDocument As XmlDocument = New XmlDocument
 
 
-            writeMode = newDocument.CreateElement("Shortcuts")
-            newDocument.AppendChild(writeMode)
+            root = newDocument.CreateElement("Shortcuts")
+            newDocument.AppendChild(root)
 
             For i = 0 To MainForm.theKeys.Length
-                If mike(i, 1) <> "" Then
-                    Dim DaElement2, DaURL2, writeMode2 As XmlNode
+                If pairs(i, 1) <> "" Then
+                    Dim DaElement2, DaURL2, hotKeyNode As XmlNode
 
 
-                    writeMode2 = newDocument.CreateElement("HotKey")
+                    hotKeyNode = newDocument.CreateElement("HotKey")
                     DaElement2 = newDocument.CreateElement("Key")
                     DaURL2 = newDocument.CreateElement("URL")
 
 
-                    writeMode2.AppendChild(DaElement2)
-                    writeMode2.AppendChild(DaURL2)
-                    DaURL2.AppendChild(newDocument.CreateTextNode(mike(i, 2)))
+                    hotKeyNode.AppendChild(DaElement2)
+                    hotKeyNode.AppendChild(DaURL2)
+                    DaURL2.AppendChild(newDocument.CreateTextNode(pairs(i, 2)))
 
-                    DaElement2.AppendChild(newDocument.CreateTextNode(mike(i, 1)))
-                    newDocument.DocumentElement.AppendChild(writeMode2)
+                    DaElement2.AppendChild(newDocument.CreateTextNode(pairs(i, 1)))
+                    newDocument.DocumentElement.AppendChild(hotKeyNode)
                 End If
             Next
 
             newDocument.Save("HotKeys.xml")
 
-            Dim think As New Edit
+            Dim newEdit As New Edit
 
-            think.Show()
+            newEdit.Show()
             Me.Close()
 
         Else
