@@ -11,7 +11,7 @@ Public Class Edit
     ''' Holds one key and its website, so the two node lists read on load can be paired up.
     ''' </summary>
     Public Structure Key_URL
-        Public KeY As String
+        Public Key As String
         Public URL As String
     End Structure
 
@@ -116,7 +116,7 @@ Public Class Edit
         ' Keys and URLs come from two separate lists and are matched by position, so each HotKey
         ' should hold one Key and one URL.
         For Each DaElement In DaNodeList
-            myInfo(i).KeY = DaElement.InnerText.ToString
+            myInfo(i).Key = DaElement.InnerText.ToString
             i = i + 1
         Next
 
@@ -129,8 +129,8 @@ Public Class Edit
 
         For i = 0 To myInfo.Length - 1
             ' Unused slots keep a Nothing key, which compares equal to "" and is skipped.
-            If myInfo(i).KeY <> "" Then
-                ListHotKeys.Items.Add(myInfo(i).KeY + " :goes to: " + myInfo(i).URL)
+            If myInfo(i).Key <> "" Then
+                ListHotKeys.Items.Add(myInfo(i).Key + " :goes to: " + myInfo(i).URL)
             End If
         Next
 
