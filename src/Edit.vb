@@ -116,13 +116,13 @@ Public Class Edit
         ' Keys and URLs come from two separate lists and are matched by position, so each HotKey
         ' should hold one Key and one URL.
         For Each DaElement In DaNodeList
-            myInfo(i).Key = DaElement.InnerText.ToString
+            myInfo(i).Key = DaElement.InnerText
             i = i + 1
         Next
 
         i = 0
         For Each DaURL In DaURLList
-            myInfo(i).URL = DaURL.InnerText.ToString
+            myInfo(i).URL = DaURL.InnerText
             i = i + 1
         Next
 
