@@ -6,18 +6,13 @@
 Public Class InternetExplorer
 
     Private address As String
-    Private shown As Boolean
 
     Public Sub Navigate2(ByVal URL As Object)
         address = CStr(URL)
     End Sub
 
-    Public Property Visible() As Boolean
-        Get
-            Return shown
-        End Get
+    Public WriteOnly Property Visible() As Boolean
         Set(ByVal value As Boolean)
-            shown = value
             If value Then
                 Console.WriteLine("Internet Explorer window opens on " + address)
             End If
